@@ -28,7 +28,7 @@ Partial Public Class Form1
         MenuStrip1.Items(MenuStrip1.Items.IndexOfKey("EditToolStripMenuItem")).Visible = False
 
         ' Create the text box print object
-        textBoxPrint = New TextBoxPrint
+        textPrinter = New TextBoxPrint
 
         ' Add idle processing event handler
         AddHandler Application.Idle, AddressOf onIdle
@@ -72,8 +72,9 @@ Partial Public Class Form1
 
             ' Paste only enabled if there is text on the clipboard
             Dim data As IDataObject = Clipboard.GetDataObject()
-            Me.PasteToolStripMenuItem.Enabled = data.GetDataPresent(DataFormats.Text)
-            Me.PasteToolStripButton.Enabled = data.GetDataPresent(DataFormats.Text)
+            ' Mono gives Nothing while the clipboard is empty
+            Me.PasteToolStripMenuItem.Enabled = data IsNot Nothing AndAlso data.GetDataPresent(DataFormats.Text)
+            Me.PasteToolStripButton.Enabled = Me.PasteToolStripMenuItem.Enabled
 
             ' Cut and copy only enabled if text is selected in the active text box
             If activeChild.TextBox.SelectedText.Length > 0 Then
@@ -290,12 +291,15 @@ Partial Public Class Form1
         If (Not activeChild Is Nothing) Then
             ' PrintDocument raises PrintPage again for as long as HasMorePages is True, so
             ' printing continues page by page until Print returns False.
-            e.HasMorePages = textBoxPrint.Print(activeChild.TextBox, e)
+            e.HasMorePages = textPrinter.Print(activeChild.TextBox, e)
         End If
 
     End Sub
 
     Private Sub ExitToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
+
+        ' Closing the main window ends the program; FormClosing saves the settings
+        Me.Close()
 
     End Sub
 
@@ -632,4 +636,88 @@ Partial Public Class Form1
         ' Show the results
         ShowResults(function_code, Nothing, 0, 0, psData, len, 0, rc_a)
     End Sub
+
+    ''' <summary>
+    ''' Shows or hides the menus that need a session window.
+    ''' </summary>
+    Private Sub DisplayMenuItemsForChildWindow(ByVal show As Boolean)
+
+        Me.EditToolStripMenuItem.Visible = show
+        Me.PSFunctionToolStripMenuItem.Visible = show
+        Me.OtherFunctionsToolStripMenuItem.Visible = show
+        Me.WindowToolStripMenuItem.Visible = show
+
+    End Sub
+
+    ''' <summary>
+    ''' Writes text to the file at path. On failure shows why and returns False.
+    ''' </summary>
+    Private Function WriteFile(ByVal path As String, ByVal text As String) As Boolean
+
+        Try
+            File.WriteAllText(path, text)
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+            Return False
+        End Try
+        Return True
+
+    End Function
+
+    ''' <summary>
+    ''' Appends one block to the active window: the function, what went in, what came back and the
+    ''' return code, each number with its name where it has one. details adds lines that decode the
+    ''' data that came back.
+    ''' </summary>
+    Private Sub ShowResults(ByVal functionCode As UInt16, ByVal dataIn As Byte(), ByVal lengthIn As UInt32, ByVal positionIn As UInt32, _
+                            ByVal dataOut As Byte(), ByVal lengthOut As UInt32, ByVal positionOut As UInt32, ByVal returnCode As UInt16, _
+                            Optional ByVal details As String = "")
+
+        Dim activeChild As MDIChildForm = CType(Me.ActiveMdiChild, MDIChildForm)
+        Dim sb As New System.Text.StringBuilder
+
+        sb.AppendFormat("{0,15}: {1} ({2}){3}", "Function", functionCode, CType(functionCode, Whllapi.FunctionCode).ToString, Environment.NewLine)
+        If dataIn IsNot Nothing Then
+            sb.AppendFormat("{0,15}: {1}{2}", "Data in", DataToText(dataIn), Environment.NewLine)
+        End If
+        sb.AppendFormat("{0,15}: {1}{2}", "Length in", lengthIn, Environment.NewLine)
+        sb.AppendFormat("{0,15}: {1}{2}", "Position in", positionIn, Environment.NewLine)
+        If dataOut IsNot Nothing Then
+            sb.AppendFormat("{0,15}: {1}{2}", "Data out", DataToText(dataOut), Environment.NewLine)
+        End If
+        sb.AppendFormat("{0,15}: {1}{2}", "Length out", lengthOut, Environment.NewLine)
+        sb.AppendFormat("{0,15}: {1}{2}", "Position out", positionOut, Environment.NewLine)
+        sb.Append(details)
+        sb.AppendFormat("{0,15}: {1} ({2}){3}", "Return code", returnCode, CType(returnCode, Whllapi.ReturnCode).ToString, Environment.NewLine)
+        sb.Append(Environment.NewLine)
+
+        activeChild.TextBox.AppendText(sb.ToString)
+
+    End Sub
+
+    ''' <summary>
+    ''' Data as text: printable characters as they are, other bytes as &lt;hex&gt;, trailing zero bytes
+    ''' left out, and a new line every 80 bytes so that a screen copy shows its rows.
+    ''' </summary>
+    Private Function DataToText(ByVal data As Byte()) As String
+
+        Dim last As Integer = data.Length - 1
+        While last >= 0 AndAlso data(last) = 0
+            last -= 1
+        End While
+        Dim sb As New System.Text.StringBuilder
+        For i As Integer = 0 To last
+            If i > 0 AndAlso i Mod 80 = 0 Then
+                sb.Append(Environment.NewLine).Append(New String(" "c, 17))
+            End If
+            If data(i) >= 32 AndAlso data(i) < 127 Then
+                sb.Append(ChrW(data(i)))
+            Else
+                sb.AppendFormat("<{0:X2}>", data(i))
+            End If
+        Next
+        Return sb.ToString
+
+    End Function
+
 End Class

@@ -26,7 +26,7 @@ Partial Public Class Form1
         Dim activeChild As MDIChildForm = _
             DirectCast(ActiveMdiChild, MDIChildForm)
 
-        Dim fn As UInt16 = CopyPSToString
+        Dim fn As UInt16 = CopyPresentationSpaceToString
         Dim dataLen As UInt16
         Dim data As Byte()
         Dim dataLength As UInt16
@@ -107,7 +107,7 @@ Partial Public Class Form1
         Dim activeChild As MDIChildForm = _
             DirectCast(ActiveMdiChild, MDIChildForm)
 
-        Dim fn As UInt16 = CopyStringToPS
+        Dim fn As UInt16 = CopyStringToPresentationSpace
         Dim dataLen As UInt16
         Dim data As Byte()
         Dim dataLength As UInt16
@@ -319,7 +319,7 @@ Partial Public Class Form1
         Dim activeChild As MDIChildForm = _
             DirectCast(ActiveMdiChild, MDIChildForm)
 
-        Dim fn As UInt16 = SearchPS
+        Dim fn As UInt16 = SearchPresentationSpace
         Dim dataLen As UInt16
         Dim data As Byte()
         Dim dataLength As UInt16
@@ -357,7 +357,7 @@ Partial Public Class Form1
         Dim activeChild As MDIChildForm = _
             DirectCast(ActiveMdiChild, MDIChildForm)
 
-        Dim fn As UInt16 = ReservePS
+        Dim fn As UInt16 = Reserve
         ' No buffer is passed, and only the returned code in pos is shown.
         Dim dataLen As UInt16 = 0
         Dim pos As UInt16 = 0
@@ -378,7 +378,7 @@ Partial Public Class Form1
         Dim activeChild As MDIChildForm = _
             DirectCast(ActiveMdiChild, MDIChildForm)
 
-        Dim fn As UInt16 = FreePS
+        Dim fn As UInt16 = Release
         Dim dataLen As UInt16 = 0
         Dim pos As UInt16 = 0
 
@@ -772,7 +772,7 @@ Partial Public Class Form1
 
             'Parse parameters
             Dim parameters() As String = _
-                dlgUserInput.String1.Split(",", " ")
+                dlgUserInput.String1.Split(","c, " "c)
             ' The input is split on commas and spaces; empty pieces from doubled separators match
             ' no case below.
             Dim parameter As String
@@ -1041,7 +1041,8 @@ Partial Public Class Form1
             ReDim data(dataLen - 1)
             Dim testData(dataLen - 1) As Byte
             For i As Integer = 0 To dlgUserInput.String1.Length - 1
-                testData(i) = CType(data(i) = AscW(dlgUserInput.String1(i)), Byte)
+                data(i) = CByte(AscW(dlgUserInput.String1(i)))
+                testData(i) = data(i)
             Next
             pos = 0
 
