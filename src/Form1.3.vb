@@ -27,6 +27,9 @@ Partial Public Class Form1
         ' Turn off the Edit menu until a text window is active
         MenuStrip1.Items(MenuStrip1.Items.IndexOfKey("EditToolStripMenuItem")).Visible = False
 
+        ' The toolbar shows at start
+        ToolbarToolStripMenuItem.Checked = True
+
         ' Create the text box print object
         textPrinter = New TextBoxPrint
 
@@ -263,7 +266,8 @@ Partial Public Class Form1
 
     Private Sub PageSetupToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PageSetupToolStripMenuItem.Click
 
-        ' Display page setup dialog
+        ' Display page setup dialog; what is chosen there is what is printed
+        PageSetupDialog1.Document = Me.PrintDocument1
         PageSetupDialog1.ShowDialog()
 
     End Sub
@@ -278,6 +282,7 @@ Partial Public Class Form1
 
     Private Sub PrintToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintToolStripMenuItem.Click, PrintToolStripButton.Click
 
+        PrintDialog1.Document = Me.PrintDocument1
         If PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
             PrintDocument1.Print()
         End If
@@ -635,6 +640,34 @@ Partial Public Class Form1
 
         ' Show the results
         ShowResults(function_code, Nothing, 0, 0, psData, len, 0, rc_a)
+    End Sub
+
+    Private Sub ToolbarToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolbarToolStripMenuItem.Click
+
+        ' Show or hide the toolbar, checked while it shows
+        ToolStrip1.Visible = Not ToolbarToolStripMenuItem.Checked
+        ToolbarToolStripMenuItem.Checked = ToolStrip1.Visible
+
+    End Sub
+
+    Private Sub CascadeToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CascadeToolStripMenuItem.Click
+        Me.LayoutMdi(MdiLayout.Cascade)
+    End Sub
+
+    Private Sub TileHorizontalToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TileHorizontalToolStripMenuItem.Click
+        Me.LayoutMdi(MdiLayout.TileHorizontal)
+    End Sub
+
+    Private Sub TileVerticalToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TileVerticalToolStripMenuItem.Click
+        Me.LayoutMdi(MdiLayout.TileVertical)
+    End Sub
+
+    Private Sub AboutWHLLAPI3270VBToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AboutWHLLAPI3270VBToolStripMenuItem.Click, HelpToolStripButton.Click
+
+        MessageBox.Show("WHLLAPI3270VB " & My.Application.Info.Version.ToString & Environment.NewLine & Environment.NewLine & _
+                        "Tries out a terminal emulator's WinHLLAPI library by hand: File > New loads the library, and each " & _
+                        "item of the PS Function and Other Functions menus makes one WinHLLAPI call.", "About WHLLAPI3270VB")
+
     End Sub
 
     ''' <summary>

@@ -1229,5 +1229,187 @@ Partial Public Class Form1
 
 #End Region
 
+#Region "Window services"
+
+    Private Sub QueryCloseInterceptToolStripMenuItem_Click( _
+        ByVal sender As System.Object, _
+        ByVal e As System.EventArgs) Handles QueryCloseInterceptToolStripMenuItem.Click
+
+        Dim pos As UInt16
+        Dim data As Byte() = CallWithSessionID(sender, QueryCloseIntercept, 1, 0, pos)
+        If data IsNot Nothing Then
+            ShowResults(QueryCloseIntercept, data, 1, 0, Nothing, 0, 0, pos)
+        End If
+
+    End Sub
+
+    Private Sub ConnectWindowServicesToolStripMenuItem_Click( _
+        ByVal sender As System.Object, _
+        ByVal e As System.EventArgs) Handles ConnectWindowServicesToolStripMenuItem.Click, DisconnectWindowServicesToolStripMenuItem.Click
+
+        Dim fn As UInt16 = ConnectWindowServices
+        If sender Is DisconnectWindowServicesToolStripMenuItem Then
+            fn = DisconnectWindowServices
+        End If
+        Dim pos As UInt16
+        Dim data As Byte() = CallWithSessionID(sender, fn, 1, 0, pos)
+        If data IsNot Nothing Then
+            'Save results
+            If pos = 0 Then
+                ' Enables the window services items while connected
+                DirectCast(ActiveMdiChild, MDIChildForm).WindowServicesConnected = (fn = ConnectWindowServices)
+            End If
+            ShowResults(fn, data, 1, 0, Nothing, 0, 0, pos)
+        End If
+
+    End Sub
+
+    Private Sub QueryWindowCoordinatesToolStripMenuItem_Click( _
+        ByVal sender As System.Object, _
+        ByVal e As System.EventArgs) Handles QueryWindowCoordinatesToolStripMenuItem.Click
+
+        Dim pos As UInt16
+        ' Bytes 1 to 16 come back as left, top, right and bottom, 4 bytes each
+        Dim data As Byte() = CallWithSessionID(sender, QueryWindowCoordinates, 17, 0, pos)
+        If data IsNot Nothing Then
+            Dim coordinates As String = String.Format("{0,15}: {1}, {2}, {3}, {4}{5}", "Coordinates", BitConverter.ToInt32(data, 1), _
+                BitConverter.ToInt32(data, 5), BitConverter.ToInt32(data, 9), BitConverter.ToInt32(data, 13), Environment.NewLine)
+            ShowResults(QueryWindowCoordinates, Nothing, 17, 0, data, 17, 0, pos, coordinates)
+        End If
+
+    End Sub
+
+    Private Sub WindowStatusQueryToolStripMenuItem_Click( _
+        ByVal sender As System.Object, _
+        ByVal e As System.EventArgs) Handles WindowStatusQueryToolStripMenuItem.Click
+
+        Dim pos As UInt16
+        Dim data As Byte() = CallWithSessionID(sender, Whllapi.FunctionCode.WindowStatus, 16, Whllapi.WindowStatus.Query, pos)
+        If data IsNot Nothing Then
+            ' Bytes 2 and 3 come back as the state flags
+            Dim state As Whllapi.SetWindowStatus = CType(BitConverter.ToUInt16(data, 2), Whllapi.SetWindowStatus)
+            ShowResults(Whllapi.FunctionCode.WindowStatus, Nothing, 16, 0, data, 16, 0, pos, _
+                        String.Format("{0,15}: {1}{2}", "Window status", state.ToString, Environment.NewLine))
+        End If
+
+    End Sub
+
+    Private Sub WindowStatusToolStripMenuItem_Click( _
+        ByVal sender As System.Object, _
+        ByVal e As System.EventArgs) Handles WindowStatusToolStripMenuItem.Click
+
+        ' Get a reference to the active MDI child form
+        Dim activeChild As MDIChildForm = _
+            DirectCast(ActiveMdiChild, MDIChildForm)
+
+        Dim fn As UInt16 = Whllapi.FunctionCode.WindowStatus
+        Dim dataLen As UInt16 = 16
+        Dim data(dataLen - 1) As Byte
+        Dim pos As UInt16 = 0
+
+        ' The dialog for this function code asks for the session ID alone, so this one is set up
+        ' here, as Start Emulator does
+        dlgUserInput.Text = sender.ToString
+        dlgUserInput.Description = "Set the terminal emulation window size, location and visible state."
+        dlgUserInput.Label1 = "Session ID:"
+        dlgUserInput.String1 = "A"
+        dlgUserInput.Label2 = "Window state (for example MAXIMIZE, or SHOW,ACTIVATE):"
+        dlgUserInput.String2 = "MAXIMIZE"
+        dlgUserInput.label2TextBox.Show()
+        dlgUserInput.str2TextBox.Show()
+
+        'Display dialog to get user input
+        If dlgUserInput.ShowDialog() = Windows.Forms.DialogResult.OK Then
+
+            Dim state As Whllapi.SetWindowStatus
+            If Not [Enum].TryParse(dlgUserInput.String2, True, state) Then
+                MessageBox.Show("Not a window state: " & dlgUserInput.String2)
+                Return
+            End If
+
+            'Initialize
+            data(0) = CByte(AscW(dlgUserInput.String1(0)))
+            data(1) = Whllapi.WindowStatus._Set
+            ' Bytes 2 and 3 hold the flags, low byte first
+            BitConverter.GetBytes(CType(state, UInt16)).CopyTo(data, 2)
+
+            'Call WinHLLAPI
+            activeChild.whllapi.WinHLLAPIDelegate(fn, data, dataLen, pos)
+
+            'Show results
+            ShowResults(fn, data, 16, 0, Nothing, 0, 0, pos, _
+                        String.Format("{0,15}: {1}{2}", "Window status", state.ToString, Environment.NewLine))
+
+        End If
+
+    End Sub
+
+    Private Sub ChangePSToolStripMenuItem_Click( _
+        ByVal sender As System.Object, _
+        ByVal e As System.EventArgs) Handles ChangePSToolStripMenuItem.Click
+
+        ' Get a reference to the active MDI child form
+        Dim activeChild As MDIChildForm = _
+            DirectCast(ActiveMdiChild, MDIChildForm)
+
+        Dim fn As UInt16 = Whllapi.FunctionCode.ChangePresentationSpaceWindowName
+        Dim pos As UInt16 = 0
+
+        'Display dialog to get user input
+        If dlgUserInput.GetUserInput(sender.ToString, fn) = _
+           Windows.Forms.DialogResult.OK Then
+
+            'Initialize: session ID, set or reset, then the name ended by a zero byte
+            Dim name As Byte() = System.Text.Encoding.ASCII.GetBytes(dlgUserInput.String2)
+            Dim data(name.Length + 2) As Byte
+            data(0) = CByte(AscW(dlgUserInput.String1(0)))
+            ' An empty name resets the window title
+            data(1) = If(name.Length = 0, Whllapi.ChangePresentationSpaceWindowName.Reset, Whllapi.ChangePresentationSpaceWindowName._Set)
+            name.CopyTo(data, 2)
+            Dim dataLen As UInt16 = data.Length
+
+            'Call WinHLLAPI
+            activeChild.whllapi.WinHLLAPIDelegate(fn, data, dataLen, pos)
+
+            'Show results
+            ShowResults(fn, data, data.Length, 0, Nothing, 0, 0, pos)
+
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' Asks for the session ID with the dialog of fn and calls WinHLLAPI with a buffer of dataLen
+    ''' bytes that holds it in byte 0 and second in byte 1. Returns the buffer as the call left it,
+    ''' and the return code in pos, or Nothing when the dialog is cancelled.
+    ''' </summary>
+    Private Function CallWithSessionID(ByVal sender As Object, ByVal fn As UInt16, ByVal dataLen As UInt16, _
+                                       ByVal second As Byte, ByRef pos As UInt16) As Byte()
+
+        ' Get a reference to the active MDI child form
+        Dim activeChild As MDIChildForm = _
+            DirectCast(ActiveMdiChild, MDIChildForm)
+
+        'Display dialog to get user input
+        If dlgUserInput.GetUserInput(sender.ToString, fn) <> _
+           Windows.Forms.DialogResult.OK Then
+            Return Nothing
+        End If
+
+        'Initialize
+        Dim data(dataLen - 1) As Byte
+        data(0) = CByte(AscW(dlgUserInput.String1(0)))
+        If dataLen > 1 Then
+            data(1) = second
+        End If
+        pos = 0
+
+        'Call WinHLLAPI
+        activeChild.whllapi.WinHLLAPIDelegate(fn, data, dataLen, pos)
+        Return data
+
+    End Function
+
+#End Region
 
 End Class
