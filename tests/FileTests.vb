@@ -12,11 +12,7 @@ Public Class FileTests
             StringAssert.Contains("Description: WinHLLAPI stand-in", ui.Text)
             Assert.IsTrue(ui.Form.PSFunctionToolStripMenuItem.Visible)
             Assert.IsTrue(ui.Form.EditToolStripMenuItem.Visible)
-            Dim offered As String = Nothing
-            ui.ClickWith(ui.Form.NewToolStripButton, Sub(f)
-                                                          offered = DirectCast(f, DlgUserInput).String1
-                                                          Ui.Press(f, "Cancel")
-                                                      End Sub)
+            Dim offered As String = ui.Offered(ui.Form.NewToolStripButton)
             StringAssert.EndsWith(".so", offered)
             Assert.IsTrue(File.Exists(offered))
         End Using

@@ -2,12 +2,6 @@
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
 Public Class OtherFunctionsTests
 
-    Private Shared Function Connected() As Ui
-        Dim ui As New Ui()
-        ui.Click(ui.Form.ConnectPSToolStripMenuItem, "A")
-        Return ui
-    End Function
-
     <Test>
     Public Sub QuerySystemAndQuerySessions()
         Using ui As New Ui()
@@ -31,7 +25,7 @@ Public Class OtherFunctionsTests
 
     <Test>
     Public Sub HostNotificationTellsScreenChangesAndEnablesItsItems()
-        Using ui As Ui = Connected()
+        Using ui As Ui = Ui.Connected()
             ui.Click(ui.Form.StartHostNotificationToolStripMenuItem, "AX")
             Assert.AreEqual(2, ui.Rc)
             ui.Click(ui.Form.StartHostNotificationToolStripMenuItem, "AB")
@@ -52,7 +46,7 @@ Public Class OtherFunctionsTests
 
     <Test>
     Public Sub PauseWaitsOrReturnsAtOnceOnAPendingUpdate()
-        Using ui As Ui = Connected()
+        Using ui As Ui = Ui.Connected()
             Dim watch As Stopwatch = Stopwatch.StartNew()
             ui.Click(ui.Form.PauseToolStripMenuItem, "1")
             Assert.AreEqual(0, ui.Rc)
@@ -68,7 +62,7 @@ Public Class OtherFunctionsTests
 
     <Test>
     Public Sub ResetSystemStopsHostNotification()
-        Using ui As Ui = Connected()
+        Using ui As Ui = Ui.Connected()
             ui.Click(ui.Form.StartHostNotificationToolStripMenuItem, "AB")
             ui.Click(ui.Form.ResetSystemToolStripMenuItem)
             Assert.AreEqual(0, ui.Rc)
@@ -79,7 +73,7 @@ Public Class OtherFunctionsTests
 
     <Test>
     Public Sub KeystrokeInterceptQueuesTheKeysThatGetKeyGetsAndPostApplies()
-        Using ui As Ui = Connected()
+        Using ui As Ui = Ui.Connected()
             ui.Click(ui.Form.StartKeystrokeInterceptToolStripMenuItem, "AD")
             Assert.AreEqual(0, ui.Rc)
             ui.Click(ui.Form.SendKeyToolStripMenuItem, "@E")
@@ -133,12 +127,7 @@ Public Class OtherFunctionsTests
                 End If
             Next
             Assert.AreEqual("True", ui.Value("Result"))
-            Dim offered As String = Nothing
-            ui.ClickWith(ui.Form.StartEmulatorToolStripMenuItem, Sub(f)
-                                                                      offered = DirectCast(f, DlgUserInput).String2
-                                                                      Ui.Press(f, "Cancel")
-                                                                  End Sub)
-            Assert.AreEqual("-model 2", offered)
+            Assert.AreEqual("-model 2", ui.Offered(ui.Form.StartEmulatorToolStripMenuItem, 2))
         End Using
     End Sub
 

@@ -6,12 +6,6 @@
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
 Public Class PsFunctionTests
 
-    Private Shared Function Connected() As Ui
-        Dim ui As New Ui()
-        ui.Click(ui.Form.ConnectPSToolStripMenuItem, "A")
-        Return ui
-    End Function
-
     <Test>
     Public Sub ConnectPSEnablesTheMenuOnlyForItsSession()
         Using ui As New Ui()
@@ -28,7 +22,7 @@ Public Class PsFunctionTests
 
     <Test>
     Public Sub DisconnectPSDisablesTheMenu()
-        Using ui As Ui = Connected()
+        Using ui As Ui = Ui.Connected()
             ui.Click(ui.Form.DisconnectPSToolStripMenuItem)
             Assert.AreEqual(0, ui.Rc)
             Ui.Look(ui.Form.PSFunctionToolStripMenuItem)
@@ -38,7 +32,7 @@ Public Class PsFunctionTests
 
     <Test>
     Public Sub SendKeyTypesAtTheCursorAndEnterReachesTheHost()
-        Using ui As Ui = Connected()
+        Using ui As Ui = Ui.Connected()
             ui.Click(ui.Form.SendKeyToolStripMenuItem, "HELLO")
             Assert.AreEqual(0, ui.Rc)
             ui.Click(ui.Form.CopyPSToStringToolStripMenuItem, "176|5")
@@ -53,7 +47,7 @@ Public Class PsFunctionTests
 
     <Test>
     Public Sub ReserveInhibitsTypingUntilReleaseAndWaitTellsIt()
-        Using ui As Ui = Connected()
+        Using ui As Ui = Ui.Connected()
             ui.Click(ui.Form.ReserveToolStripMenuItem)
             Assert.AreEqual(0, ui.Rc)
             ui.Click(ui.Form.WaitToolStripMenuItem)
@@ -68,7 +62,7 @@ Public Class PsFunctionTests
 
     <Test>
     Public Sub SetCursorMovesWhatQueryCursorLocationTells()
-        Using ui As Ui = Connected()
+        Using ui As Ui = Ui.Connected()
             ui.Click(ui.Form.SetCursorToolStripMenuItem, "500")
             Assert.AreEqual(0, ui.Rc)
             ui.Click(ui.Form.QueryCursorLocationToolStripMenuItem)
@@ -80,7 +74,7 @@ Public Class PsFunctionTests
 
     <Test>
     Public Sub ConvertPositionAndRowColumn()
-        Using ui As Ui = Connected()
+        Using ui As Ui = Ui.Connected()
             ui.Click(ui.Form.ConvertPositionRowColToolStripMenuItem, "AP|81")
             Assert.AreEqual("2", ui.Value("Length out"))
             Assert.AreEqual(1, ui.Rc)
@@ -95,7 +89,7 @@ Public Class PsFunctionTests
 
     <Test>
     Public Sub QueryFieldAttributeTellsProtection()
-        Using ui As Ui = Connected()
+        Using ui As Ui = Ui.Connected()
             ui.Click(ui.Form.QueryFieldAttributeToolStripMenuItem, "176")
             Assert.AreEqual("64", ui.Value("Length out"))
             ui.Click(ui.Form.QueryFieldAttributeToolStripMenuItem, "1")
@@ -107,7 +101,7 @@ Public Class PsFunctionTests
 
     <Test>
     Public Sub CopyPSIsTheWholeScreenFromQuerySessionsAndTwiceAsLongWithEab()
-        Using ui As Ui = Connected()
+        Using ui As Ui = Ui.Connected()
             ui.Click(ui.Form.CopyPSToolStripMenuItem)
             Assert.AreEqual("1920", ui.Value("Length out"))
             StringAssert.Contains(" USERID   ===>", ui.Last)
@@ -127,7 +121,7 @@ Public Class PsFunctionTests
 
     <Test>
     Public Sub CopyStringToPSIsSeenInCopyPSAndCopyPSToStringStopsAtTheEnd()
-        Using ui As Ui = Connected()
+        Using ui As Ui = Ui.Connected()
             ui.Click(ui.Form.CopyStringToPSToolStripMenuItem, "176|ABC")
             Assert.AreEqual(0, ui.Rc)
             ui.Click(ui.Form.CopyPSToolStripMenuItem)
@@ -141,7 +135,7 @@ Public Class PsFunctionTests
 
     <Test>
     Public Sub CopyStringToFieldFillsAnInputFieldThatCopyFieldToStringReads()
-        Using ui As Ui = Connected()
+        Using ui As Ui = Ui.Connected()
             ui.Click(ui.Form.CopyStringToFieldToolStripMenuItem, "180|JOHNSMITHX")
             Assert.AreEqual(0, ui.Rc)
             ui.Click(ui.Form.CopyFieldToStringToolStripMenuItem, "178|20")
@@ -153,7 +147,7 @@ Public Class PsFunctionTests
 
     <Test>
     Public Sub CopyOIATellsTheSessionState()
-        Using ui As Ui = Connected()
+        Using ui As Ui = Ui.Connected()
             ui.Click(ui.Form.CopyOIAToolStripMenuItem)
             Assert.AreEqual(0, ui.Rc)
             StringAssert.StartsWith("<01>A   CONNECTED   READY", ui.Value("Data out"))
@@ -162,7 +156,7 @@ Public Class PsFunctionTests
 
     <Test>
     Public Sub FindFieldPositionAndLength()
-        Using ui As Ui = Connected()
+        Using ui As Ui = Ui.Connected()
             ui.Click(ui.Form.FindFieldPositionToolStripMenuItem, "NU|1")
             Assert.AreEqual("176", ui.Value("Length out"))
             ui.Click(ui.Form.FindFieldPositionToolStripMenuItem, "PP|176")
@@ -176,7 +170,7 @@ Public Class PsFunctionTests
 
     <Test>
     Public Sub SearchPSAndSearchFieldFindAString()
-        Using ui As Ui = Connected()
+        Using ui As Ui = Ui.Connected()
             ui.Click(ui.Form.SearchPSToolStripMenuItem, "USERID|1")
             Assert.AreEqual("162", ui.Value("Length out"))
             ui.Click(ui.Form.SearchPSToolStripMenuItem, "NOPE|1")
@@ -194,18 +188,14 @@ Public Class PsFunctionTests
         Dim back As String = pcFile & ".back"
         Dim bytes As Byte() = {0, 1, 2, 65, 13, 10, 255}
         IO.File.WriteAllBytes(pcFile, bytes)
-        Using ui As Ui = Connected()
+        Using ui As Ui = Ui.Connected()
             ui.Click(ui.Form.SendFileToolStripMenuItem, pcFile & " A: TEST DATA A")
             Assert.AreEqual(3, ui.Rc)
             ui.Click(ui.Form.ReceiveFileToolStripMenuItem, back & " A: TEST DATA A (ASCII CRLF")
             Assert.AreEqual(3, ui.Rc)
             Assert.AreEqual(bytes, IO.File.ReadAllBytes(back))
-            Dim offered As String = Nothing
-            ui.ClickWith(ui.Form.SendFileToolStripMenuItem, Sub(f)
-                                                                 offered = DirectCast(f, DlgUserInput).String1
-                                                                 Ui.Answer("/no/such/file A: TEST DATA A")(f)
-                                                             End Sub)
-            Assert.AreEqual(pcFile & " A: TEST DATA A", offered)
+            Assert.AreEqual(pcFile & " A: TEST DATA A", ui.Offered(ui.Form.SendFileToolStripMenuItem))
+            ui.Click(ui.Form.SendFileToolStripMenuItem, "/no/such/file A: TEST DATA A")
             Assert.AreEqual(302, ui.Rc)
         End Using
         IO.File.Delete(pcFile)

@@ -29,6 +29,24 @@ Public Class Ui
         End If
     End Sub
 
+    ''' <summary>A session window connected to session A</summary>
+    Public Shared Function Connected() As Ui
+        Dim ui As New Ui()
+        ui.Click(ui.Form.ConnectPSToolStripMenuItem, "A")
+        Return ui
+    End Function
+
+    ''' <summary>What the dialog that item opens offers in its first or second box; cancels it</summary>
+    Public Function Offered(ByVal item As ToolStripItem, Optional ByVal box As Integer = 1) As String
+        Dim shown As String = Nothing
+        ClickWith(item, Sub(f)
+                            Dim dlg As DlgUserInput = DirectCast(f, DlgUserInput)
+                            shown = If(box = 1, dlg.String1, dlg.String2)
+                            Press(f, "Cancel")
+                        End Sub)
+        Return shown
+    End Function
+
     Public Shared ReadOnly Property StandIn As String
         Get
             Return Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "..", "..", "stubs", "libwhllapi.so")

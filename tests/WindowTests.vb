@@ -5,8 +5,7 @@ Imports System.IO
 Public Class WindowTests
 
     Private Shared Function WithWindowServices() As Ui
-        Dim ui As New Ui()
-        ui.Click(ui.Form.ConnectPSToolStripMenuItem, "A")
+        Dim ui As Ui = Ui.Connected()
         ui.Click(ui.Form.ConnectWindowServicesToolStripMenuItem, "A")
         Return ui
     End Function
