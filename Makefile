@@ -13,7 +13,8 @@ stubs/lib%.so: stubs/%.c
 
 test: all
 	dotnet build tests -c Release
-	$(MONO) $(NUNIT) tests/bin/Release/net48/WHLLAPI3270VB.Tests.dll --workers=0 --noresult
+	# The tests keep their settings apart from the program's
+	XDG_DATA_HOME=$(CURDIR)/tests/bin/settings $(MONO) $(NUNIT) tests/bin/Release/net48/WHLLAPI3270VB.Tests.dll --workers=0 --noresult
 
 run: all
 	$(MONO) $(EXE)
