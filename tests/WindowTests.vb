@@ -114,7 +114,6 @@ Public Class WindowTests
         Using ui As New Ui()
             ui.Child.TextBox.Text = String.Join(Environment.NewLine, Enumerable.Range(1, 200).Select(Function(i) "line " & i))
             Dim pages As Integer = 0
-            Dim lastPage As String = Nothing
             AddHandler ui.Form.PrintDocument1.PrintPage, Sub(s, e) pages += 1
             Dim preview As Action(Of Form) = Sub(f)
                                                  Dim watch As Stopwatch = Stopwatch.StartNew()
