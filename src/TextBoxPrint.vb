@@ -15,6 +15,14 @@ Public Class TextBoxPrint
     ''' </summary>
     Public Function Print(ByVal textBox As TextBox, ByVal e As PrintPageEventArgs) As Boolean
 
+        ' Under Mono a printer's page (libgdiplus on a PostScript surface, which has no visible
+        ' bounds) draws text in points where the margins are in hundredths of an inch: scaled
+        ' down, the text stays inside the margins instead of running off the paper.
+        ' Each page of a document comes on the same Graphics there, so the scale is set anew.
+        If e.Graphics.VisibleClipBounds.IsEmpty Then
+            e.Graphics.ResetTransform()
+            e.Graphics.ScaleTransform(0.72F, 0.72F)
+        End If
         Dim text As String = textBox.Text.Substring(Math.Min(offset, textBox.Text.Length))
         Dim area As RectangleF = e.MarginBounds
         ' Whole lines only, so that no line is cut at the bottom of a page
