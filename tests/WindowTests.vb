@@ -132,13 +132,14 @@ Public Class WindowTests
     End Sub
 
     <Test>
-    Public Sub PrintWritesTheTextToThePdfPrinter()
+    Public Sub PrintWritesEveryLineOfSeveralPagesToThePdfPrinter()
         Dim folder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "PDF")
         Directory.CreateDirectory(folder)
         Dim before As String() = Directory.GetFiles(folder, "*.pdf")
         Using ui As New Ui()
-            Dim marker As String = "printed " & Guid.NewGuid().ToString("N")
-            ui.Child.TextBox.Text = marker
+            Dim marker As String = Guid.NewGuid().ToString("N")
+            Dim lines As String() = Enumerable.Range(1, 180).Select(Function(i) "Line " & i.ToString("000") & " " & marker & " " & New String("x"c, 28)).ToArray()
+            ui.Child.TextBox.Text = String.Join(Environment.NewLine, lines)
             ui.ClickWith(ui.Form.PrintToolStripMenuItem, Sub(f) Ui.Press(f, "OK"))
             Dim watch As Stopwatch = Stopwatch.StartNew()
             Dim made As String() = {}
@@ -148,8 +149,11 @@ Public Class WindowTests
             End While
             Assert.AreEqual(1, made.Length, "no PDF came")
             Threading.Thread.Sleep(1000)
-            Dim text As Process = Process.Start(New ProcessStartInfo("pdftotext", """" & made(0) & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            StringAssert.Contains(marker, text.StandardOutput.ReadToEnd())
+            Dim text As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & made(0) & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim printed As String = text.StandardOutput.ReadToEnd()
+            ' pdftotext ends each page with a form feed; every line comes once, in order
+            Assert.Greater(printed.Count(Function(c) c = ControlChars.FormFeed), 1)
+            Assert.AreEqual(lines, printed.Split(ControlChars.Lf, ControlChars.FormFeed).Select(Function(l) l.Trim()).Where(Function(l) l.Contains(marker)).ToArray())
         End Using
     End Sub
 
