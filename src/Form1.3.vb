@@ -274,7 +274,9 @@ Partial Public Class Form1
 
     Private Sub PrintPreviewToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintPreviewToolStripMenuItem.Click
 
-        ' Display print preview dialog
+        ' Display print preview dialog. Mono's Print and Print Preview dialogs each leave their
+        ' controller in the document, so it gets a plain one first.
+        PrintDocument1.PrintController = New System.Drawing.Printing.StandardPrintController
         PrintPreviewDialog1.Document = Me.PrintDocument1
         PrintPreviewDialog1.ShowDialog()
 
@@ -282,6 +284,7 @@ Partial Public Class Form1
 
     Private Sub PrintToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintToolStripMenuItem.Click, PrintToolStripButton.Click
 
+        PrintDocument1.PrintController = New System.Drawing.Printing.StandardPrintController
         PrintDialog1.Document = Me.PrintDocument1
         If PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
             PrintDocument1.Print()

@@ -109,48 +109,60 @@ Public Class WindowTests
         End Using
     End Sub
 
+    ''' <summary>Opens Print Preview and closes it once its pages are made; gives how many of them went to the preview</summary>
+    Private Shared Function Preview(ByVal ui As Ui) As Integer
+        Dim pages As Integer = 0
+        Dim count As Drawing.Printing.PrintPageEventHandler = Sub(s, e) If ui.Form.PrintDocument1.PrintController.IsPreview Then pages += 1
+        AddHandler ui.Form.PrintDocument1.PrintPage, count
+        ui.ClickWith(ui.Form.PrintPreviewToolStripMenuItem, Sub(f)
+                                                                 Dim watch As Stopwatch = Stopwatch.StartNew()
+                                                                 While pages = 0 AndAlso watch.ElapsedMilliseconds < 10000
+                                                                     Application.DoEvents()
+                                                                 End While
+                                                                 f.Close()
+                                                             End Sub)
+        RemoveHandler ui.Form.PrintDocument1.PrintPage, count
+        Return pages
+    End Function
+
+    ''' <summary>Prints with OK in the Print dialog and gives the text of the PDF that comes</summary>
+    Private Shared Function Print(ByVal ui As Ui) As String
+        Dim folder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "PDF")
+        Directory.CreateDirectory(folder)
+        Dim before As String() = Directory.GetFiles(folder, "*.pdf")
+        ui.ClickWith(ui.Form.PrintToolStripMenuItem, Sub(f) Ui.Press(f, "OK"))
+        Dim watch As Stopwatch = Stopwatch.StartNew()
+        Dim made As String() = {}
+        While made.Length = 0 AndAlso watch.ElapsedMilliseconds < 30000
+            Threading.Thread.Sleep(500)
+            made = Directory.GetFiles(folder, "*.pdf").Except(before).ToArray()
+        End While
+        Assert.AreEqual(1, made.Length, "no PDF came")
+        Threading.Thread.Sleep(1000)
+        Dim text As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & made(0) & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Return text.StandardOutput.ReadToEnd()
+    End Function
+
     <Test>
-    Public Sub PrintPreviewShowsEveryPageAndAgain()
+    Public Sub PrintPreviewAfterAPrintShowsEveryPageAndAgain()
         Using ui As New Ui()
             ui.Child.TextBox.Text = String.Join(Environment.NewLine, Enumerable.Range(1, 200).Select(Function(i) "line " & i))
-            Dim pages As Integer = 0
-            AddHandler ui.Form.PrintDocument1.PrintPage, Sub(s, e) pages += 1
-            Dim preview As Action(Of Form) = Sub(f)
-                                                 Dim watch As Stopwatch = Stopwatch.StartNew()
-                                                 While pages = 0 AndAlso watch.ElapsedMilliseconds < 10000
-                                                     Application.DoEvents()
-                                                 End While
-                                                 f.Close()
-                                             End Sub
-            ui.ClickWith(ui.Form.PrintPreviewToolStripMenuItem, preview)
-            Dim first As Integer = pages
+            ' The print before must not keep the preview's pages from it
+            Print(ui)
+            Dim first As Integer = Preview(ui)
             Assert.Greater(first, 1)
-            pages = 0
-            ui.ClickWith(ui.Form.PrintPreviewToolStripMenuItem, preview)
-            Assert.AreEqual(first, pages)
+            Assert.AreEqual(first, Preview(ui))
         End Using
     End Sub
 
     <Test>
-    Public Sub PrintWritesEveryLineOfSeveralPagesToThePdfPrinter()
-        Dim folder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "PDF")
-        Directory.CreateDirectory(folder)
-        Dim before As String() = Directory.GetFiles(folder, "*.pdf")
+    Public Sub PrintAfterAPreviewWritesEveryLineOfSeveralPagesToThePdfPrinter()
         Using ui As New Ui()
             Dim marker As String = Guid.NewGuid().ToString("N")
             Dim lines As String() = Enumerable.Range(1, 180).Select(Function(i) "Line " & i.ToString("000") & " " & marker & " " & New String("x"c, 28)).ToArray()
             ui.Child.TextBox.Text = String.Join(Environment.NewLine, lines)
-            ui.ClickWith(ui.Form.PrintToolStripMenuItem, Sub(f) Ui.Press(f, "OK"))
-            Dim watch As Stopwatch = Stopwatch.StartNew()
-            Dim made As String() = {}
-            While made.Length = 0 AndAlso watch.ElapsedMilliseconds < 30000
-                Threading.Thread.Sleep(500)
-                made = Directory.GetFiles(folder, "*.pdf").Except(before).ToArray()
-            End While
-            Assert.AreEqual(1, made.Length, "no PDF came")
-            Threading.Thread.Sleep(1000)
-            Dim text As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & made(0) & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            Dim printed As String = text.StandardOutput.ReadToEnd()
+            Preview(ui)
+            Dim printed As String = Print(ui)
             ' pdftotext ends each page with a form feed; every line comes once, in order
             Assert.Greater(printed.Count(Function(c) c = ControlChars.FormFeed), 1)
             Assert.AreEqual(lines, printed.Split(ControlChars.Lf, ControlChars.FormFeed).Select(Function(l) l.Trim()).Where(Function(l) l.Contains(marker)).ToArray())
