@@ -228,6 +228,8 @@ Partial Public Class Form1
                 ' The title WHLLAPI marks a window that has no file yet; any other title is used
                 ' as the file path.
                 WriteFile(activeChild.Text, activeChild.TextBox.Text)
+            Else
+                SaveAsToolStripMenuItem_Click(sender, e)
             End If
 
         Else

@@ -33,7 +33,11 @@ Public Class FileTests
         Dim source As String = Path.GetTempFileName()
         Dim target As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".txt")
         File.WriteAllText(source, "first line")
-        Using ui As New Ui(False)
+        Using ui As New Ui()
+            ' A session window has no file yet, so Save asks for one
+            ui.ClickWith(ui.Form.SaveToolStripMenuItem, Ui.FileName(target, "Save"))
+            Assert.AreEqual(ui.Text, File.ReadAllText(target))
+            File.Delete(target)
             ui.ClickWith(ui.Form.OpenToolStripMenuItem, Ui.FileName(source, "Open"))
             Assert.AreEqual("first line", ui.Text)
             ui.ClickWith(ui.Form.SaveAsToolStripMenuItem, Ui.FileName(target, "Save"))
