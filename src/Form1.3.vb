@@ -559,7 +559,7 @@ Partial Public Class Form1
             End If
             If dlgUserInput.String1.Chars(1) = "R" Then
                 ' Positions separated by comma or colon
-                Dim rc() As String = dlgUserInput.String2.Split(", :".ToCharArray)      ' Row and column
+                Dim rc() As String = dlgUserInput.String2.Split(", :".ToCharArray, StringSplitOptions.RemoveEmptyEntries)      ' Row and column
                 ' For example, 12:40 sets length to 12 and position to 40 before the call. With
                 ' fewer than two parts, or a second character other than P or R, both stay 0.
                 If rc.Length >= 2 Then

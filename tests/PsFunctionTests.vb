@@ -80,6 +80,8 @@ Public Class PsFunctionTests
             Assert.AreEqual(1, ui.Rc)
             ui.Click(ui.Form.ConvertPositionRowColToolStripMenuItem, "AR|2,1")
             Assert.AreEqual(81, ui.Rc)
+            ui.Click(ui.Form.ConvertPositionRowColToolStripMenuItem, "AR|2, 2")
+            Assert.AreEqual(82, ui.Rc)
             ui.Click(ui.Form.ConvertPositionRowColToolStripMenuItem, "AR|25,1")
             Assert.AreEqual(0, ui.Rc)
             ui.Click(ui.Form.ConvertPositionRowColToolStripMenuItem, "ZP|81")
