@@ -604,10 +604,11 @@ Partial Public Class Form1
             Dim exceptionMessage As String = ""
             Try
                 ' A failed start is caught and written to the output instead of raising, and
-                ' emulatorProcess still refers to the unstarted Process.
+                ' emulatorProcess is left Nothing, as before any start.
                 Me.emulatorProcess.Start()
             Catch ex As Exception
                 exceptionMessage = ex.Message
+                Me.emulatorProcess = Nothing
             End Try
 
             ' Each line right-aligns its label in 15 characters, e.g. "Path" gets 11 leading
@@ -641,8 +642,9 @@ Partial Public Class Form1
 
         ' CloseMainWindow only posts a close request to the main window; True means the request
         ' was sent, not that the emulator has exited. It returns False when there is no main
-        ' window, and then the reference is kept so Stop can be tried again.
-        Dim result As Boolean = Me.emulatorProcess.CloseMainWindow
+        ' window, and then the reference is kept so Stop can be tried again. With no emulator
+        ' started it is False too.
+        Dim result As Boolean = Me.emulatorProcess IsNot Nothing AndAlso Me.emulatorProcess.CloseMainWindow
 
         If result Then
             ' Close releases this Process object without waiting for the emulator to end.

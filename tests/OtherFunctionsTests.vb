@@ -116,6 +116,8 @@ Public Class OtherFunctionsTests
         Using ui As New Ui()
             ui.Click(ui.Form.StartEmulatorToolStripMenuItem, "/no/such/program|")
             StringAssert.Contains("Exception: ", ui.Last)
+            ui.Click(ui.Form.StopEmulatorToolStripMenuItem)
+            Assert.AreEqual("False", ui.Value("Result"))
             ui.Click(ui.Form.StartEmulatorToolStripMenuItem, "x3270|-model 2")
             StringAssert.DoesNotContain("Exception", ui.Last)
             ' Until the emulator's window is up there is nothing to close
@@ -127,6 +129,8 @@ Public Class OtherFunctionsTests
                 End If
             Next
             Assert.AreEqual("True", ui.Value("Result"))
+            ui.Click(ui.Form.StopEmulatorToolStripMenuItem)
+            Assert.AreEqual("False", ui.Value("Result"))
             Assert.AreEqual("-model 2", ui.Offered(ui.Form.StartEmulatorToolStripMenuItem, 2))
         End Using
     End Sub
