@@ -591,7 +591,8 @@ Partial Public Class Form1
             ' becomes the next default.
             My.Settings.CommandLine = dlgUserInput.String2
 
-            'Initialize
+            'Initialize, releasing the Process object of an earlier start
+            If Me.emulatorProcess IsNot Nothing Then Me.emulatorProcess.Close()
             Me.emulatorProcess = New Process
 
             With Me.emulatorProcess.StartInfo
