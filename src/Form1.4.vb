@@ -846,6 +846,8 @@ Partial Public Class Form1
             dataLen = 256
             ReDim data(dataLen - 1)
             data = System.Text.Encoding.ASCII.GetBytes(dlgUserInput.String1)
+            ' The call is told the buffer holds dataLen bytes, so it gets them all
+            ReDim Preserve data(dataLen - 1)
             dataLength = dataLen
             pos = 0
 
