@@ -2,16 +2,16 @@ Public Class Whllapi
 
 #Region "WHLLAPI delegate types"
 	' Windows code uses WINAPI calling convention.
-	' .Net calling convention is unmanaged cdecel
-	<System.Runtime.InteropServices.UnmanagedFunctionPointer(System.Runtime.InteropServices.CallingConvention.Cdecl)> Public Delegate Sub WinHLLAPI(ByRef lpwFunction As UInt16, _
+	' Winapi is the platform's own: stdcall on Windows, where the library cleans its stack
+	<System.Runtime.InteropServices.UnmanagedFunctionPointer(System.Runtime.InteropServices.CallingConvention.Winapi)> Public Delegate Sub WinHLLAPI(ByRef lpwFunction As UInt16, _
 	<System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPArray)> ByVal byData() As Byte, ByRef lpwLength As UInt16, ByRef lpwReturnCode As UInt16)
 	''' <summary>
 	''' byData is passed as a pointer to the array's first element, so the array must be allocated
 	''' before the call.
 	''' </summary>
-	<System.Runtime.InteropServices.UnmanagedFunctionPointer(System.Runtime.InteropServices.CallingConvention.Cdecl)> Public Delegate Function WinHLLAPIStartup(ByVal nVersion As Short, _
+	<System.Runtime.InteropServices.UnmanagedFunctionPointer(System.Runtime.InteropServices.CallingConvention.Winapi)> Public Delegate Function WinHLLAPIStartup(ByVal nVersion As Short, _
 	<System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPArray)> ByVal byData() As Byte) As Integer
-	<System.Runtime.InteropServices.UnmanagedFunctionPointer(System.Runtime.InteropServices.CallingConvention.Cdecl)> Public Delegate Function WinHLLAPICleanup() As Integer
+	<System.Runtime.InteropServices.UnmanagedFunctionPointer(System.Runtime.InteropServices.CallingConvention.Winapi)> Public Delegate Function WinHLLAPICleanup() As Integer
 #End Region
 
 	''' <summary>
