@@ -138,7 +138,10 @@ Public Class WindowTests
             made = Directory.GetFiles(folder, "*.pdf").Except(before).ToArray()
         End While
         Assert.AreEqual(1, made.Length, "no PDF came")
-        Threading.Thread.Sleep(1000)
+        ' The file is there before the printer has written all of it; its job ends when it has
+        Do
+            Threading.Thread.Sleep(500)
+        Loop While Process.Start(New ProcessStartInfo("lpstat", "-o") With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd().Length > 0 AndAlso watch.ElapsedMilliseconds < 60000
         Dim text As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & made(0) & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Return text.StandardOutput.ReadToEnd()
     End Function
