@@ -1,4 +1,3 @@
-Imports Whllapi
 Public Partial Class DlgUserInput
     Public toolTip1 As System.Windows.Forms.ToolTip
     Private ReadOnly sessionIDToolTip As String = "One character WinHLLAPI Session ID of the terminal emulator session. a-z or A-Z."

@@ -1,5 +1,3 @@
-Imports System.Environment
-
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 

@@ -3,10 +3,6 @@ Imports System.IO
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    #Region "Controls"
-
-    #End Region
-
     ''' <summary>
     ''' A single dialog instance is created here and shared by every command that prompts for input.
     ''' </summary>

@@ -1,5 +1,3 @@
-Imports System.Drawing.Printing
-
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
@@ -58,7 +56,6 @@ Partial Public Class Form1
     ''' when the typed name has no extension, so "notes" becomes "notes.txt".
     ''' </summary>
     Private Const fileDialogDefaultExt As String = "txt"
-    Private userInputDialog As DlgUserInput
     ''' <summary>
     ''' A form-level field starts as Nothing and stays Nothing until a process object is assigned.
     ''' Code that reads it must allow for that.

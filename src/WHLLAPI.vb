@@ -33,7 +33,7 @@ Public Class Whllapi
 	Private Declare Function FreeLibrary Lib "kernel32" (ByVal ModuleHandle As IntPtr) As IntPtr
 #End Region
 
-#Region "Impelmentation"
+#Region "Implementation"
 	Public Function LoadDll(ByVal whllapiDllFilename As String) As Boolean
 		' LoadLibrary returns zero on failure, and that zero is still stored in
 		' handleToWhllapiDll.
