@@ -382,7 +382,7 @@ Partial Public Class Form1
         Dim activeChild As MDIChildForm
 
         ' Ask the user for input
-        Dim function_code As UInt16 = 1                                                         ' Connect presentation space
+        Dim function_code As UInt16 = ConnectPresentationSpace
         If (dlgUserInput.GetUserInput(sender.ToString, function_code) = DialogResult.OK) Then
 
             ' Initialize variables for Whllapi
@@ -424,7 +424,7 @@ Partial Public Class Form1
         Dim activeChild As MDIChildForm = CType(Me.ActiveMdiChild, MDIChildForm)
 
         ' Disconnect from the presentation space
-        Dim function_code As UInt16 = 2                             ' function_code
+        Dim function_code As UInt16 = DisconnectPresentationSpace
 
         Dim len As UInt16 = 0                                       ' length
         Dim rc As UInt16 = 0                                        ' return code
@@ -446,7 +446,7 @@ Partial Public Class Form1
         ' Get the active MDI child form
         Dim activeChild As MDIChildForm = CType(Me.ActiveMdiChild, MDIChildForm)
 
-        Dim function_code As UInt16 = 3                             ' function_code
+        Dim function_code As UInt16 = SendKey
 
         ' Ask the user for input
         If (dlgUserInput.GetUserInput(sender.ToString, function_code) = DialogResult.OK) Then
@@ -481,7 +481,7 @@ Partial Public Class Form1
         Dim activeChild As MDIChildForm = CType(Me.ActiveMdiChild, MDIChildForm)
 
         ' Initialization
-        Dim function_code As UInt16 = 4                             ' function_code
+        Dim function_code As UInt16 = Wait
         Dim len As UInt16 = 0                                       ' Length
         Dim rc As UInt16 = 0                                        ' Return code
 
@@ -498,7 +498,7 @@ Partial Public Class Form1
         Dim activeChild As MDIChildForm = CType(Me.ActiveMdiChild, MDIChildForm)
 
         ' Initialization
-        Dim function_code As UInt16 = 7                             ' function code
+        Dim function_code As UInt16 = QueryCursorLocation
         Dim len As UInt16 = 0                                       ' Length 
         Dim rc As UInt16 = 0
         ' The value the call leaves in len is what the results report as the output.
@@ -513,7 +513,7 @@ Partial Public Class Form1
 
         Dim activeChild As MDIChildForm = CType(Me.ActiveMdiChild, MDIChildForm)
 
-        Dim function_code As UInt16 = 40                            ' function code
+        Dim function_code As UInt16 = SetCursor
 
         If (dlgUserInput.GetUserInput(sender.ToString, function_code) = DialogResult.OK) Then
             Dim len As UInt16 = 0                                                        ' Length (Ignored when data is Byte array)
@@ -576,7 +576,7 @@ Partial Public Class Form1
 
         Dim activeChild As MDIChildForm = CType(Me.ActiveMdiChild, MDIChildForm)
 
-        Dim function_code As UInt16 = 14                            ' Function code
+        Dim function_code As UInt16 = QueryFieldAttribute
         If (dlgUserInput.GetUserInput(sender.ToString, function_code) = DialogResult.OK) Then
             Dim sp As UInt16 = 0
             Dim sl As UInt16 = sp
@@ -599,7 +599,7 @@ Partial Public Class Form1
 
         Dim activeChild As MDIChildForm = CType(Me.ActiveMdiChild, MDIChildForm)
 
-        Dim function_code As UInt16 = 10
+        Dim function_code As UInt16 = QuerySessions
         ' Room for 26 session entries of 12 bytes each.
         Dim len As UInt16 = 312
         Dim queryData(CType((len - 1), Integer)) As Byte
@@ -627,7 +627,7 @@ Partial Public Class Form1
             End If
         Next
 
-        function_code = &H5
+        function_code = CopyPresentationSpace
         len = CType(ss, UInt16)
         If (activeChild.Eab) Then
             ' With Eab set the buffer is doubled; for example, 1920 becomes 3840 bytes.
