@@ -161,7 +161,8 @@ Public Class WindowTests
     <Test>
     Public Sub PrintAfterAPreviewWritesEveryLineOfSeveralPagesToThePdfPrinter()
         Using ui As New Ui()
-            Dim marker As String = Guid.NewGuid().ToString("N")
+            ' Upper case, as pdftotext gives a lower-case ff, fi or fl as one ligature character
+            Dim marker As String = Guid.NewGuid().ToString("N").ToUpperInvariant()
             Dim lines As String() = Enumerable.Range(1, 180).Select(Function(i) "Line " & i.ToString("000") & " " & marker & " " & New String("x"c, 28)).ToArray()
             ui.Child.TextBox.Text = String.Join(Environment.NewLine, lines)
             Preview(ui)
