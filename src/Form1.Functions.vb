@@ -52,10 +52,9 @@ Partial Public Class Form1
             ' handlers test for 0. The requested position is copied to dataPos just above so it is
             ' not lost.
             activeChild.whllapi.WinHLLAPIDelegate(fn, data, dataLen, pos)
-            Dim returnPos As UInt16 = pos
 
             'Show results
-            ShowResults(fn, data, dataLength, dataPos, Nothing, 0, 0, returnPos)
+            ShowResults(fn, data, dataLength, dataPos, Nothing, 0, 0, pos)
 
         End If
 
@@ -88,10 +87,9 @@ Partial Public Class Form1
             'Call WinHLLAPI
             Dim dataPos As UInt16 = pos
             activeChild.whllapi.WinHLLAPIDelegate(fn, data, dataLen, pos)
-            Dim returnPos As UInt16 = pos
 
             'Show results
-            ShowResults(fn, data, dataLength, dataPos, Nothing, 0, 0, returnPos)
+            ShowResults(fn, data, dataLength, dataPos, Nothing, 0, 0, pos)
 
         End If
 
@@ -126,10 +124,9 @@ Partial Public Class Form1
             'Call WinHLLAPI
             Dim dataPos As UInt16 = pos
             activeChild.whllapi.WinHLLAPIDelegate(fn, data, dataLen, pos)
-            Dim returnPos As UInt16 = pos
 
             'Show results
-            ShowResults(fn, data, dataLength, dataPos, Nothing, 0, 0, returnPos)
+            ShowResults(fn, data, dataLength, dataPos, Nothing, 0, 0, pos)
 
         End If
 
@@ -162,10 +159,9 @@ Partial Public Class Form1
             'Call WinHLLAPI
             Dim dataPos As UInt16 = pos
             activeChild.whllapi.WinHLLAPIDelegate(fn, data, dataLen, pos)
-            Dim returnPos As UInt16 = pos
 
             'Show results
-            ShowResults(fn, data, dataLength, dataPos, Nothing, 0, 0, returnPos)
+            ShowResults(fn, data, dataLength, dataPos, Nothing, 0, 0, pos)
 
         End If
 
@@ -227,10 +223,9 @@ Partial Public Class Form1
             'Call WinHLLAPI 
             Dim dataPos As UInt16 = pos
             activeChild.whllapi.WinHLLAPIDelegate(fn, data, dataLen, pos)
-            Dim returnPos As UInt16 = pos
 
             'Show results
-            ShowResults(fn, data, dataLength, dataPos, Nothing, dataLen, 0, returnPos)
+            ShowResults(fn, data, dataLength, dataPos, Nothing, dataLen, 0, pos)
 
         End If
 
@@ -263,10 +258,9 @@ Partial Public Class Form1
             'Call WinHLLAPI
             Dim dataPos As UInt16 = pos
             activeChild.whllapi.WinHLLAPIDelegate(fn, data, dataLen, pos)
-            Dim returnPos As UInt16 = pos
 
             'Show results
-            ShowResults(fn, data, dataLength, dataPos, Nothing, dataLen, 0, returnPos)
+            ShowResults(fn, data, dataLength, dataPos, Nothing, dataLen, 0, pos)
 
         End If
 
@@ -300,10 +294,9 @@ Partial Public Class Form1
             'Call WinHLLAPI
             Dim dataPos As UInt32 = pos
             activeChild.whllapi.WinHLLAPIDelegate(fn, data, dataLen, pos)
-            Dim returnPos As UInt16 = pos
 
             'Show results
-            ShowResults(fn, data, dataLength, dataPos, Nothing, dataLen, 0, returnPos)
+            ShowResults(fn, data, dataLength, dataPos, Nothing, dataLen, 0, pos)
 
         End If
 
@@ -336,10 +329,9 @@ Partial Public Class Form1
             'Call WinHLLAPI
             Dim dataPos As UInt16 = pos
             activeChild.whllapi.WinHLLAPIDelegate(fn, data, dataLen, pos)
-            Dim returnPos As UInt16 = pos
 
             'Show results
-            ShowResults(fn, data, dataLength, dataPos, Nothing, dataLen, 0, returnPos)
+            ShowResults(fn, data, dataLength, dataPos, Nothing, dataLen, 0, pos)
 
         End If
 
@@ -594,8 +586,8 @@ Partial Public Class Form1
             Me.emulatorProcess = New Process
 
             With Me.emulatorProcess.StartInfo
-                .FileName = CType(dlgUserInput.String1, String)
-                .Arguments = CType(dlgUserInput.String2, String)
+                .FileName = dlgUserInput.String1
+                .Arguments = dlgUserInput.String2
                 ' The emulator window opens maximized.
                 .WindowStyle = ProcessWindowStyle.Maximized
             End With
@@ -738,10 +730,9 @@ Partial Public Class Form1
 
             'Call WinHLLAPI
             activeChild.whllapi.WinHLLAPIDelegate(fn, data, dataLen, pos)
-            Dim returnDataLen As UInt16 = dataLen
 
             'Show results
-            ShowResults(fn, Nothing, 0, 0, data, returnDataLen, 0, pos)
+            ShowResults(fn, Nothing, 0, 0, data, dataLen, 0, pos)
 
         End If
 
@@ -789,10 +780,9 @@ Partial Public Class Form1
 
             'Call WinHLLAPI
             activeChild.whllapi.WinHLLAPIDelegate(fn, data, dataLen, pos)
-            Dim returnDataLen As UInt16 = dataLen
 
             'Show results
-            ShowResults(fn, data, dataLength, 0, Nothing, returnDataLen, 0, pos)
+            ShowResults(fn, data, dataLength, 0, Nothing, dataLen, 0, pos)
 
         End If
 
@@ -851,7 +841,6 @@ Partial Public Class Form1
 
             'Call WinHLLAPI
             activeChild.whllapi.WinHLLAPIDelegate(fn, data, dataLen, pos)
-            Dim returnDataLen As UInt16 = dataLen
 
             'Save results
             If pos = 0 Then
@@ -861,7 +850,7 @@ Partial Public Class Form1
             End If
 
             'Show results
-            ShowResults(fn, data, dataLength, 0, Nothing, returnDataLen, 0, pos)
+            ShowResults(fn, data, dataLength, 0, Nothing, dataLen, 0, pos)
 
         End If
 
@@ -927,7 +916,6 @@ Partial Public Class Form1
 
             'Call WinHLLAPI
             activeChild.whllapi.WinHLLAPIDelegate(fn, data, dataLen, pos)
-            Dim returnDataLen As UInt16 = dataLen
 
             'Save results
             If pos = 0 Then
@@ -1051,10 +1039,9 @@ Partial Public Class Form1
 
             'Call WinHLLAPI
             activeChild.whllapi.WinHLLAPIDelegate(fn, data, dataLen, pos)
-            Dim returnDataLen As UInt16 = dataLen
 
             'Show results
-            ShowResults(fn, testData, dataLen, 0, data, returnDataLen, 0, pos)
+            ShowResults(fn, testData, dataLen, 0, data, dataLen, 0, pos)
 
         End If
     End Sub
@@ -1087,7 +1074,6 @@ Partial Public Class Form1
 
             'Call WinHLLAPI
             activeChild.whllapi.WinHLLAPIDelegate(fn, data, dataLen, pos)
-            Dim returnDataLen As UInt16 = dataLen
 
             'Show results
             ShowResults(fn, data, dataLen, 0, Nothing, 0, 0, pos)
@@ -1126,7 +1112,6 @@ Partial Public Class Form1
 
             'Call WinHLLAPI
             activeChild.whllapi.WinHLLAPIDelegate(fn, data, dataLen, pos)
-            Dim returnDataLen As UInt16 = dataLen
 
             'Save results
             If pos = 0 Then
@@ -1172,7 +1157,6 @@ Partial Public Class Form1
 
             'Call WinHLLAPI
             activeChild.whllapi.WinHLLAPIDelegate(fn, data, dataLen, pos)
-            Dim returnDataLen As UInt16 = dataLen
 
             'Save results
             If pos = 0 Then
@@ -1181,7 +1165,7 @@ Partial Public Class Form1
             End If
 
             'Show results
-            ShowResults(fn, data, dataLen, 0, data, returnDataLen, 0, pos)
+            ShowResults(fn, data, dataLen, 0, data, dataLen, 0, pos)
 
         End If
 

@@ -167,7 +167,6 @@ Partial Public Class Form1
             ' bytes in all.
             Dim version(127) As Byte
             Dim result As Integer = 1
-            code = Whllapi.ReturnCode.WHLLOK                ' Initialize result code
             code = childForm.whllapi.WinHLLAPIStartupDelegate(result, version)
             ' All 126 description bytes are decoded, including any trailing zero bytes, and bytes
             ' above 127 become '?'.
@@ -389,7 +388,7 @@ Partial Public Class Form1
             Dim ar As Byte() = {CByte(AscW(dlgUserInput.String1.Chars(0)))}                     ' place holder, pass the string parameter here
             ' ar holds just the first character of the input as a one-byte session ID, so le and
             ' sl are 1.
-            Dim le As UInt16 = CType(ar.Length, UInt16)                                             ' length of string
+            Dim le As UInt16 = ar.Length                                                            ' length of string
             Dim sl As UInt16 = le                                                                   ' string length
             Dim rc As UInt16 = 0                                                                    ' check the return code (failure=1, success=0)
 
@@ -398,7 +397,6 @@ Partial Public Class Form1
 
             ' Invoke Whllapi to make the connection
             activeChild.whllapi.WinHLLAPIDelegate(function_code, ar, le, rc)
-            Dim len As UInt16 = le                                                                  ' le will be effecived length
 
             ' If the connection was successfull then
             If rc = 0 Then
@@ -462,7 +460,7 @@ Partial Public Class Form1
             Dim keyData As Byte() = System.Text.ASCIIEncoding.ASCII.GetBytes(dlgUserInput.String1)    ' place holder, pass the string parameter here
             ' ASCII encoding gives one byte per character, replacing non-ASCII characters with
             ' '?', so this length equals the byte count of keyData.
-            Dim length As UInt16 = CType(dlgUserInput.String1.Length, UInt16)
+            Dim length As UInt16 = dlgUserInput.String1.Length
             ' The copy is taken before the call, so the results show the length that was sent even
             ' if the call changes length.
             Dim sl As UInt16 = length                               ' Copy of length
@@ -486,7 +484,6 @@ Partial Public Class Form1
         Dim rc As UInt16 = 0                                        ' Return code
 
         activeChild.whllapi.WinHLLAPIDelegate(function_code, Nothing, len, rc)           ' function call
-        Dim el As UInt16 = len                                      ' Effective length
 
         ' Show the results
         ShowResults(function_code, Nothing, 0, 0, Nothing, 0, 0, rc)
@@ -579,7 +576,6 @@ Partial Public Class Form1
         Dim function_code As UInt16 = QueryFieldAttribute
         If (dlgUserInput.GetUserInput(sender.ToString, function_code) = DialogResult.OK) Then
             Dim sp As UInt16 = 0
-            Dim sl As UInt16 = sp
             Dim pos As UInt16 = 0
 
             ' Input that is not a whole number from 0 to 65535 leaves pos at 0.
@@ -589,9 +585,8 @@ Partial Public Class Form1
             activeChild.whllapi.WinHLLAPIDelegate(function_code, Nothing, sp, pos)
             ' The call leaves its return code in pos, so temp_pos keeps the requested position and
             ' sp holds the value shown as output.
-            Dim rc As UInt16 = pos
             ' Show the results
-            ShowResults(function_code, Nothing, 0, temp_pos, Nothing, sp, 0, rc)
+            ShowResults(function_code, Nothing, 0, temp_pos, Nothing, sp, 0, pos)
         End If
     End Sub
 
@@ -602,40 +597,40 @@ Partial Public Class Form1
         Dim function_code As UInt16 = QuerySessions
         ' Room for 26 session entries of 12 bytes each.
         Dim len As UInt16 = 312
-        Dim queryData(CType((len - 1), Integer)) As Byte
+        Dim queryData(len - 1) As Byte
         Dim rc_a As UInt16 = 0
         activeChild.whllapi.WinHLLAPIDelegate(function_code, queryData, len, rc_a)
         ' On a failed query the whole 312-byte buffer is shown and the screen copy is not
         ' attempted.
         If (rc_a <> 0) Then
-            ShowResults(function_code, queryData, CType(queryData.GetLength(0), UInt32), 0, Nothing, 0, 0, rc_a)
+            ShowResults(function_code, queryData, queryData.GetLength(0), 0, Nothing, 0, 0, rc_a)
             Return
         End If
 
         ' Default to 80 x 24 if the session is not found
         Dim ss As UInt32 = 1920
         ' Get the size of the PS - find session
-        For i As Integer = 0 To CType((len - 1), Integer) Step 12
+        For i As Integer = 0 To len - 1 Step 12
             ' Byte 0 of each entry is compared with the one-character session ID saved at connect
             ' time. The loop bound uses len as the query call left it.
             If queryData(i) = AscW(activeChild.SessionID) Then
                 ' Each session entry is 12 bytes, and bytes 10 and 11 of the matching entry hold
                 ' the screen size low byte first; for example, 0x80 and 0x07 give 7 * 256 + 128 =
                 ' 1920.
-                ss = CType((CType(queryData(i + 11), Integer) * 256 + CType(queryData(i + 10), Integer)), UInt32)
+                ss = queryData(i + 11) * 256 + queryData(i + 10)
                 Exit For
             End If
         Next
 
         function_code = CopyPresentationSpace
-        len = CType(ss, UInt16)
+        len = ss
         If (activeChild.Eab) Then
             ' With Eab set the buffer is doubled; for example, 1920 becomes 3840 bytes.
-            len = CType((len * 2), UInt16)
+            len = len * 2
         End If
         ' psData is sized to len after any doubling, so the copy call is given a buffer exactly as
         ' long as the length it receives.
-        Dim psData(CType((len - 1), Integer)) As Byte
+        Dim psData(len - 1) As Byte
         ' Copy entire string to characterstring.
         activeChild.whllapi.WinHLLAPIDelegate(function_code, psData, len, rc_a)
 
