@@ -23,12 +23,12 @@ Partial Class DlgUserInput
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.descriptionTextBox = New System.Windows.Forms.TextBox
-        Me.label2TextBox = New System.Windows.Forms.Label
-        Me.label1TextBox = New System.Windows.Forms.Label
+        Me.str2Label = New System.Windows.Forms.Label
+        Me.str1Label = New System.Windows.Forms.Label
         Me.str2TextBox = New System.Windows.Forms.TextBox
         Me.str1TextBox = New System.Windows.Forms.TextBox
         Me.cancelButton = New System.Windows.Forms.Button
-        Me.button1 = New System.Windows.Forms.Button
+        Me.okButton = New System.Windows.Forms.Button
         Me.SuspendLayout()
         '
         'descriptionTextBox
@@ -41,23 +41,23 @@ Partial Class DlgUserInput
         Me.descriptionTextBox.Size = New System.Drawing.Size(340, 70)
         Me.descriptionTextBox.TabIndex = 15
         '
-        'label2TextBox
+        'str2Label
         '
-        Me.label2TextBox.AutoSize = True
-        Me.label2TextBox.Location = New System.Drawing.Point(12, 140)
-        Me.label2TextBox.Name = "label2TextBox"
-        Me.label2TextBox.Size = New System.Drawing.Size(43, 13)
-        Me.label2TextBox.TabIndex = 14
-        Me.label2TextBox.Text = "String 2"
+        Me.str2Label.AutoSize = True
+        Me.str2Label.Location = New System.Drawing.Point(12, 140)
+        Me.str2Label.Name = "str2Label"
+        Me.str2Label.Size = New System.Drawing.Size(43, 13)
+        Me.str2Label.TabIndex = 14
+        Me.str2Label.Text = "String 2"
         '
-        'label1TextBox
+        'str1Label
         '
-        Me.label1TextBox.AutoSize = True
-        Me.label1TextBox.Location = New System.Drawing.Point(12, 93)
-        Me.label1TextBox.Name = "label1TextBox"
-        Me.label1TextBox.Size = New System.Drawing.Size(43, 13)
-        Me.label1TextBox.TabIndex = 13
-        Me.label1TextBox.Text = "String 1"
+        Me.str1Label.AutoSize = True
+        Me.str1Label.Location = New System.Drawing.Point(12, 93)
+        Me.str1Label.Name = "str1Label"
+        Me.str1Label.Size = New System.Drawing.Size(43, 13)
+        Me.str1Label.TabIndex = 13
+        Me.str1Label.Text = "String 1"
         '
         'str2TextBox
         '
@@ -83,15 +83,15 @@ Partial Class DlgUserInput
         Me.cancelButton.Text = "Cancel"
         Me.cancelButton.UseVisualStyleBackColor = True
         '
-        'button1
+        'okButton
         '
-        Me.button1.DialogResult = System.Windows.Forms.DialogResult.OK
-        Me.button1.Location = New System.Drawing.Point(185, 192)
-        Me.button1.Name = "button1"
-        Me.button1.Size = New System.Drawing.Size(75, 23)
-        Me.button1.TabIndex = 12
-        Me.button1.Text = "OK"
-        Me.button1.UseVisualStyleBackColor = True
+        Me.okButton.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.okButton.Location = New System.Drawing.Point(185, 192)
+        Me.okButton.Name = "okButton"
+        Me.okButton.Size = New System.Drawing.Size(75, 23)
+        Me.okButton.TabIndex = 12
+        Me.okButton.Text = "OK"
+        Me.okButton.UseVisualStyleBackColor = True
         '
         'DlgUserInput
         '
@@ -99,12 +99,12 @@ Partial Class DlgUserInput
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(364, 232)
         Me.Controls.Add(Me.descriptionTextBox)
-        Me.Controls.Add(Me.label2TextBox)
-        Me.Controls.Add(Me.label1TextBox)
+        Me.Controls.Add(Me.str2Label)
+        Me.Controls.Add(Me.str1Label)
         Me.Controls.Add(Me.str2TextBox)
         Me.Controls.Add(Me.str1TextBox)
         Me.Controls.Add(Me.cancelButton)
-        Me.Controls.Add(Me.button1)
+        Me.Controls.Add(Me.okButton)
         Me.Name = "DlgUserInput"
         Me.Text = "Get User Input"
         Me.ResumeLayout(False)
@@ -112,10 +112,10 @@ Partial Class DlgUserInput
 
     End Sub
     Private WithEvents descriptionTextBox As System.Windows.Forms.TextBox
-    Public WithEvents label2TextBox As System.Windows.Forms.Label
-    Private WithEvents label1TextBox As System.Windows.Forms.Label
+    Public WithEvents str2Label As System.Windows.Forms.Label
+    Private WithEvents str1Label As System.Windows.Forms.Label
     Public WithEvents str2TextBox As System.Windows.Forms.TextBox
     Public WithEvents str1TextBox As System.Windows.Forms.TextBox
     Private WithEvents cancelButton As System.Windows.Forms.Button
-    Private WithEvents button1 As System.Windows.Forms.Button
+    Private WithEvents okButton As System.Windows.Forms.Button
 End Class

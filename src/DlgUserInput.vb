@@ -16,18 +16,18 @@ Public Partial Class DlgUserInput
     End Property
     Public Property Label1() As String
         Get
-            Return label1TextBox.Text
+            Return str1Label.Text
         End Get
         Set(ByVal value As String)
-            label1TextBox.Text = value
+            str1Label.Text = value
         End Set
     End Property
     Public Property Label2() As String
         Get
-            Return label2TextBox.Text
+            Return str2Label.Text
         End Get
         Set(ByVal value As String)
-            label2TextBox.Text = value
+            str2Label.Text = value
         End Set
     End Property
     Public Property String1() As String
@@ -182,10 +182,10 @@ Public Partial Class DlgUserInput
                 toolTip1.SetToolTip(str2TextBox, dialogData.toolTip2)
                 ' Show is also needed after a one-parameter function has hidden these controls on
                 ' an earlier call to the same instance.
-                label2TextBox.Show() 'Hide is not supported in design mode, so show/hide bottom box as required
+                str2Label.Show() 'Hide is not supported in design mode, so show/hide bottom box as required
                 str2TextBox.Show()
             Else
-                label2TextBox.Hide()
+                str2Label.Hide()
                 str2TextBox.Hide()
             End If
             Me.ShowDialog()

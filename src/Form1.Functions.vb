@@ -421,7 +421,7 @@ Partial Public Class Form1
             "Send command parameters that you would normally " & _
             "enter at the DOS prompt."
         dlgUserInput.toolTip1.SetToolTip(dlgUserInput.str1TextBox, s1Tooltip)
-        dlgUserInput.label2TextBox.Hide()
+        dlgUserInput.str2Label.Hide()
         dlgUserInput.str2TextBox.Hide()
 
         'Display dialog to get user input
@@ -480,7 +480,7 @@ Partial Public Class Form1
             "RECEIVE command parameters that you would normally " & _
             "enter at the DOS prompt."
         dlgUserInput.toolTip1.SetToolTip(dlgUserInput.str1TextBox, s1Tooltip)
-        dlgUserInput.label2TextBox.Hide()
+        dlgUserInput.str2Label.Hide()
         dlgUserInput.str2TextBox.Hide()
 
         'Display dialog to get user input
@@ -566,7 +566,7 @@ Partial Public Class Form1
         dlgUserInput.String1 = My.Settings.TerminalEmulatorFilename
         dlgUserInput.Label2 = "Command line parameters (Optional):"
         dlgUserInput.String2 = My.Settings.CommandLine
-        dlgUserInput.label2TextBox.Show()
+        dlgUserInput.str2Label.Show()
         dlgUserInput.str2TextBox.Show()
 
         'Display dialog to get user input
@@ -1302,7 +1302,7 @@ Partial Public Class Form1
         dlgUserInput.String1 = "A"
         dlgUserInput.Label2 = "Window state (for example MAXIMIZE, or SHOW,ACTIVATE):"
         dlgUserInput.String2 = "MAXIMIZE"
-        dlgUserInput.label2TextBox.Show()
+        dlgUserInput.str2Label.Show()
         dlgUserInput.str2TextBox.Show()
 
         'Display dialog to get user input

@@ -124,7 +124,7 @@ Partial Public Class Form1
         Else
             dlgUserInput.String1 = My.Settings.WhllapiDll64
         End If
-        dlgUserInput.label2TextBox.Hide()
+        dlgUserInput.str2Label.Hide()
         dlgUserInput.str2TextBox.Hide()
 
         ' If the user clicked OK then
