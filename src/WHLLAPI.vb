@@ -39,19 +39,19 @@ Public Class Whllapi
 		' handleToWhllapiDll.
 		handleToWhllapiDll = LoadLibrary(whllapiDllFilename)
 		If handleToWhllapiDll <> IntPtr.Zero Then
-			Dim fnPtr As IntPtr
-			Dim fnPtr2 As IntPtr
-			Dim fnPtr3 As IntPtr
-			fnPtr = GetProcAddress(handleToWhllapiDll, "WinHLLAPI")
-			fnPtr2 = GetProcAddress(handleToWhllapiDll, "WinHLLAPIStartup")
-			fnPtr3 = GetProcAddress(handleToWhllapiDll, "WinHLLAPICleanup")
+			Dim winHLLAPIPtr As IntPtr
+			Dim startupPtr As IntPtr
+			Dim cleanupPtr As IntPtr
+			winHLLAPIPtr = GetProcAddress(handleToWhllapiDll, "WinHLLAPI")
+			startupPtr = GetProcAddress(handleToWhllapiDll, "WinHLLAPIStartup")
+			cleanupPtr = GetProcAddress(handleToWhllapiDll, "WinHLLAPICleanup")
 			' Success needs all three entry points. If any is missing this returns False, but the
 			' library stays loaded and handleToWhllapiDll keeps its handle, so FreeDll can still
 			' release it.
-			If fnPtr <> IntPtr.Zero AndAlso fnPtr2 <> IntPtr.Zero AndAlso fnPtr3 <> IntPtr.Zero Then
-				WinHLLAPIDelegate = System.Runtime.InteropServices.Marshal.GetDelegateForFunctionPointer(fnPtr, GetType(WinHLLAPI))
-				WinHLLAPIStartupDelegate = System.Runtime.InteropServices.Marshal.GetDelegateForFunctionPointer(fnPtr2, GetType(WinHLLAPIStartup))
-				WinHLLAPICleanupDelegate = System.Runtime.InteropServices.Marshal.GetDelegateForFunctionPointer(fnPtr3, GetType(WinHLLAPICleanup))
+			If winHLLAPIPtr <> IntPtr.Zero AndAlso startupPtr <> IntPtr.Zero AndAlso cleanupPtr <> IntPtr.Zero Then
+				WinHLLAPIDelegate = System.Runtime.InteropServices.Marshal.GetDelegateForFunctionPointer(winHLLAPIPtr, GetType(WinHLLAPI))
+				WinHLLAPIStartupDelegate = System.Runtime.InteropServices.Marshal.GetDelegateForFunctionPointer(startupPtr, GetType(WinHLLAPIStartup))
+				WinHLLAPICleanupDelegate = System.Runtime.InteropServices.Marshal.GetDelegateForFunctionPointer(cleanupPtr, GetType(WinHLLAPICleanup))
 				Return True
 			End If
 		End If
