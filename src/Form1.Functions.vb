@@ -943,7 +943,7 @@ Partial Public Class Form1
             DirectCast(ActiveMdiChild, MDIChildForm)
 
         Dim fn As UInt16 = Pause
-        Dim pauseIs As UInt16
+        Dim pauseSeconds As UInt16
         Dim pos As UInt16 = 0
 
         'Display dialog to get user input
@@ -951,16 +951,16 @@ Partial Public Class Form1
            Windows.Forms.DialogResult.OK Then
 
             'Initialize
-            UInt16.TryParse(dlgUserInput.String1, pauseIs)
+            UInt16.TryParse(dlgUserInput.String1, pauseSeconds)
             ' The value sent is twice the number entered, e.g. 5 sends 10. It travels in the
             ' length argument, and no data buffer is passed.
-            Dim pauseTs As UInt16 = pauseIs * 2
+            Dim pauseHalfSeconds As UInt16 = pauseSeconds * 2
 
             'Call WinHLLAPI
-            activeChild.whllapi.WinHLLAPIDelegate(fn, Nothing, pauseTs, pos)
+            activeChild.whllapi.WinHLLAPIDelegate(fn, Nothing, pauseHalfSeconds, pos)
 
             'Show results
-            ShowResults(fn, Nothing, pauseTs, 0, Nothing, 0, 0, pos)
+            ShowResults(fn, Nothing, pauseHalfSeconds, 0, Nothing, 0, 0, pos)
 
         End If
 
@@ -1030,10 +1030,10 @@ Partial Public Class Form1
             'Initialize
             dataLen = 8
             ReDim data(dataLen - 1)
-            Dim testData(dataLen - 1) As Byte
+            Dim sentData(dataLen - 1) As Byte
             For i As Integer = 0 To dlgUserInput.String1.Length - 1
                 data(i) = CByte(AscW(dlgUserInput.String1(i)))
-                testData(i) = data(i)
+                sentData(i) = data(i)
             Next
             pos = 0
 
@@ -1041,7 +1041,7 @@ Partial Public Class Form1
             activeChild.whllapi.WinHLLAPIDelegate(fn, data, dataLen, pos)
 
             'Show results
-            ShowResults(fn, testData, dataLen, 0, data, dataLen, 0, pos)
+            ShowResults(fn, sentData, dataLen, 0, data, dataLen, 0, pos)
 
         End If
     End Sub

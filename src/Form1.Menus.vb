@@ -166,8 +166,8 @@ Partial Public Class Form1
             ' Bytes 0 and 1 receive the version numbers and bytes 2 to 127 the description, 128
             ' bytes in all.
             Dim version(127) As Byte
-            Dim result As Integer = 1
-            code = childForm.whllapi.WinHLLAPIStartupDelegate(result, version)
+            Dim requestedVersion As Integer = 1
+            code = childForm.whllapi.WinHLLAPIStartupDelegate(requestedVersion, version)
             ' All 126 description bytes are decoded, including any trailing zero bytes, and bytes
             ' above 127 become '?'.
             Dim desc As String = System.Text.ASCIIEncoding.ASCII.GetString(version, 2, 126)
@@ -417,7 +417,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub DisconnectPSToolStripMenuItem_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DisconnectPSToolStripMenuItem.Click
+    Private Sub DisconnectPSToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DisconnectPSToolStripMenuItem.Click
 
         Dim activeChild As MDIChildForm = CType(Me.ActiveMdiChild, MDIChildForm)
 
@@ -439,7 +439,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub SendKeyToolStripMenuItem_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SendKeyToolStripMenuItem.Click
+    Private Sub SendKeyToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SendKeyToolStripMenuItem.Click
 
         ' Get the active MDI child form
         Dim activeChild As MDIChildForm = CType(Me.ActiveMdiChild, MDIChildForm)
@@ -552,12 +552,12 @@ Partial Public Class Form1
             End If
             If dlgUserInput.String1.Chars(1) = "R" Then
                 ' Positions separated by comma or colon
-                Dim rc() As String = dlgUserInput.String2.Split(", :".ToCharArray, StringSplitOptions.RemoveEmptyEntries)      ' Row and column
+                Dim rowColumn() As String = dlgUserInput.String2.Split(", :".ToCharArray, StringSplitOptions.RemoveEmptyEntries) ' Row and column
                 ' For example, 12:40 sets length to 12 and position to 40 before the call. With
                 ' fewer than two parts, or a second character other than P or R, both stay 0.
-                If rc.Length >= 2 Then
-                    UInteger.TryParse(rc(0), length)                                        ' Row (Length is used as temporary value holder)
-                    UInteger.TryParse(rc(1), position)                                      ' Column (Position is used as temporary value holder)
+                If rowColumn.Length >= 2 Then
+                    UInteger.TryParse(rowColumn(0), length)                                 ' Row (Length is used as temporary value holder)
+                    UInteger.TryParse(rowColumn(1), position)                               ' Column (Position is used as temporary value holder)
                 End If
             End If
             ' The call overwrites position, so its input value is saved first for the results.
@@ -598,17 +598,17 @@ Partial Public Class Form1
         ' Room for 26 session entries of 12 bytes each.
         Dim len As UInt16 = 312
         Dim queryData(len - 1) As Byte
-        Dim rc_a As UInt16 = 0
-        activeChild.whllapi.WinHLLAPIDelegate(function_code, queryData, len, rc_a)
+        Dim rc As UInt16 = 0
+        activeChild.whllapi.WinHLLAPIDelegate(function_code, queryData, len, rc)
         ' On a failed query the whole 312-byte buffer is shown and the screen copy is not
         ' attempted.
-        If (rc_a <> 0) Then
-            ShowResults(function_code, queryData, queryData.GetLength(0), 0, Nothing, 0, 0, rc_a)
+        If (rc <> 0) Then
+            ShowResults(function_code, queryData, queryData.GetLength(0), 0, Nothing, 0, 0, rc)
             Return
         End If
 
         ' Default to 80 x 24 if the session is not found
-        Dim ss As UInt32 = 1920
+        Dim screenSize As UInt32 = 1920
         ' Get the size of the PS - find session
         For i As Integer = 0 To len - 1 Step 12
             ' Byte 0 of each entry is compared with the one-character session ID saved at connect
@@ -617,13 +617,13 @@ Partial Public Class Form1
                 ' Each session entry is 12 bytes, and bytes 10 and 11 of the matching entry hold
                 ' the screen size low byte first; for example, 0x80 and 0x07 give 7 * 256 + 128 =
                 ' 1920.
-                ss = queryData(i + 11) * 256 + queryData(i + 10)
+                screenSize = queryData(i + 11) * 256 + queryData(i + 10)
                 Exit For
             End If
         Next
 
         function_code = CopyPresentationSpace
-        len = ss
+        len = screenSize
         If (activeChild.Eab) Then
             ' With Eab set the buffer is doubled; for example, 1920 becomes 3840 bytes.
             len = len * 2
@@ -632,10 +632,10 @@ Partial Public Class Form1
         ' long as the length it receives.
         Dim psData(len - 1) As Byte
         ' Copy entire string to characterstring.
-        activeChild.whllapi.WinHLLAPIDelegate(function_code, psData, len, rc_a)
+        activeChild.whllapi.WinHLLAPIDelegate(function_code, psData, len, rc)
 
         ' Show the results
-        ShowResults(function_code, Nothing, 0, 0, psData, len, 0, rc_a)
+        ShowResults(function_code, Nothing, 0, 0, psData, len, 0, rc)
     End Sub
 
     Private Sub ToolbarToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolbarToolStripMenuItem.Click
